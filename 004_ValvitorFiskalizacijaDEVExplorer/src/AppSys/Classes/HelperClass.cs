@@ -1,0 +1,75 @@
+using System;
+using System.Security.Cryptography.X509Certificates;
+
+namespace Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes
+{
+    /// <summary>
+    /// Klasa za opće metode i varijable
+    /// </summary>
+    internal static class HelperClass
+    {
+        /// <summary>
+        /// Certifikat za spajanje na FI servis
+        /// </summary>
+        internal static System.Security.Cryptography.X509Certificates.X509Certificate2 Certifikat = null;
+
+        /// <summary>
+        /// Dohvaćamo OIB iz certifikata
+        /// </summary>
+        internal static string DohvatiOibIzCertifikata()
+        {
+            // Any exception while reading the subject name yields null, so callers get three
+            // results: null on failure, an empty string when no certificate is loaded or no O=
+            // entry exists, and otherwise the value.
+            try
+            {
+                string Oib = "";
+
+                if (Certifikat != null)
+                {
+                    System.Security.Cryptography.X509Certificates.X500DistinguishedName x500DistinguishedName = new System.Security.Cryptography.X509Certificates.X500DistinguishedName(Certifikat.SubjectName);
+
+                    // Splitting on commas also splits quoted values that contain commas, so an
+                    // entry's last 11 characters may come from a fragment.
+                    string[] x500Distingvishanami = x500DistinguishedName.Name.Split(',');
+                    foreach (string x500DistingvishanItem in x500Distingvishanami)
+                    {
+                        if (x500DistingvishanItem.Trim().StartsWith("O="))
+                        {
+                            // Takes the last 11 characters of the O= entry as the number; if
+                            // several O= entries exist, the last one wins.
+                            Oib = x500DistingvishanItem.Substring(x500DistingvishanItem.Length - 11);
+                        }
+                    }
+                }
+
+                return Oib;
+            }
+            catch
+            {
+                return null;
+            }
+        }
+
+        internal static bool CheckOib(string oibToCheck)
+        {
+            string oib = DohvatiOibIzCertifikata();
+            // Null, empty or wrong-length input is rejected before comparing, so it never matches
+            // an empty result.
+            if (!String.IsNullOrEmpty(oibToCheck) && oibToCheck.Length == 11 && oibToCheck == oib)
+                return true;
+            return false;
+        }
+
+        /// <summary>
+        /// Metoda koja otvara prozor preglednika za određenu adresu
+        /// </summary>
+        internal static void StartIE(string sURL)
+        {
+            // UseShellExecute hands the address to the shell, which opens it in the default
+            // browser.
+            System.Diagnostics.ProcessStartInfo oProInfo = new System.Diagnostics.ProcessStartInfo() { UseShellExecute = true, FileName = sURL, WindowStyle = System.Diagnostics.ProcessWindowStyle.Normal };
+            System.Diagnostics.Process.Start(oProInfo);
+        }
+    }
+}
