@@ -1,0 +1,28 @@
+#!/usr/bin/env bash
+# Builds, tests and starts the parts of the program; see README.md.
+set -e
+here=$(cd "$(dirname "$0")" && pwd)
+cd "$here"
+export MONO_IOMAP=all
+
+# Runs a command on the current display, or on a new Xvfb one when none is set.
+on_display() {
+  if [ -n "$DISPLAY" ]; then "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" "$@"; fi
+}
+
+build() {
+  dotnet build Fiskalizacija.sln -nologo -v q
+}
+
+case "$1" in
+  build) build ;;
+  test)
+    build
+    runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
+    for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+      home=$(mktemp -d)
+      HOME=$home XDG_CONFIG_HOME=$home/.config xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll"
+    done ;;
+  zki) on_display mono 001_FiskalizacijaDEVcfSample/src/bin/Debug/net48/FiskalizacijaDEVcfSample.exe ;;
+  *) echo "usage: $0 build|test|zki"; exit 2 ;;
+esac
