@@ -11,7 +11,7 @@ on_display() {
 }
 
 build() {
-  dotnet build Fiskalizacija.sln -nologo -v q
+  dotnet build Fiskalizacija.slnx -nologo -v q
 }
 
 case "$1" in
