@@ -24,5 +24,10 @@ case "$1" in
       HOME=$home XDG_CONFIG_HOME=$home/.config xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll"
     done ;;
   zki) on_display mono 001_FiskalizacijaDEVcfSample/src/bin/Debug/net48/FiskalizacijaDEVcfSample.exe ;;
-  *) echo "usage: $0 build|test|zki"; exit 2 ;;
+  systray)
+    app=002_ValvitorFiskalizacijaDEVSysTray/src/bin/Debug/net48/ValvitorFiskalizacijaDEVSysTray.exe
+    if [ -n "$DISPLAY" ]; then mono "$app"
+    else xvfb-run -a -s "-screen 0 1280x1024x24" sh -c "trayer --edge top --align right --widthtype pixel --width 200 --heighttype pixel --height 32 & sleep 1; mono $app"; fi ;;
+  cis) mono stubs/CisServer/bin/Debug/net48/CisServer.exe "${2:?usage: $0 cis <port>}" ;;
+  *) echo "usage: $0 build|test|zki|systray|cis <port>"; exit 2 ;;
 esac

@@ -209,9 +209,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             {
                 // Tells Refresh to reload this exact file list rather than rescan the folder.
                 isOpenedFile = true;
-                // The folder comes from the first selected file, cut at its last backslash:
-                // "C:\Data\a.xml" gives "C:\Data".
-                currentFolder = ofd.FileName.Substring(0, ofd.FileName.LastIndexOf("\\"));
+                // The folder comes from the first selected file: "/data/a.xml" gives "/data".
+                currentFolder = Path.GetDirectoryName(ofd.FileName);
                 currentFileNames = ofd.FileNames;
                 ProcessFilesName(currentFileNames);
             }
