@@ -2,9 +2,6 @@
 // column for each public property of the listed objects, the focused row's object, and export of
 // the rows to Excel (NPOI), PDF (PDFsharp) and RTF (written here).
 using System;
-using System.Collections;
-using System.ComponentModel;
-using System.IO;
 using System.Windows.Forms;
 using DevExpress.Internal;
 
