@@ -19,10 +19,12 @@ case "$1" in
   test)
     build
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
+    failed=0
     for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
       home=$(mktemp -d)
-      HOME=$home XDG_CONFIG_HOME=$home/.config xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll"
-    done ;;
+      HOME=$home XDG_CONFIG_HOME=$home/.config xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow || failed=1
+    done
+    exit $failed ;;
   zki) on_display mono 001_FiskalizacijaDEVcfSample/src/bin/Debug/net48/FiskalizacijaDEVcfSample.exe ;;
   systray)
     app=002_ValvitorFiskalizacijaDEVSysTray/src/bin/Debug/net48/ValvitorFiskalizacijaDEVSysTray.exe

@@ -51,7 +51,7 @@ Public Class frmZKItest
 
     Public Shared Function AppFolder() As String
         Return System.IO.Path.GetDirectoryName( _
-          System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+          New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
     End Function
 
     'imporat certifikata u store

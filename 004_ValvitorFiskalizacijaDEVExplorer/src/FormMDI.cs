@@ -59,7 +59,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             {
                 using (frm)
                 {
-                    frm.ShowDialog(this);
+                    frm.ShowDialog();
                 }
             }
         }

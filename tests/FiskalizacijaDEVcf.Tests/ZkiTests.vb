@@ -81,23 +81,23 @@ Public Class ZkiTests
         Return DirectCast(f.Controls.Find(name, True)(0), T)
     End Function
 
-    ' Runs act while a timer closes each modal window it opens; gives back the title, message
-    ' box text and list rows each showed.
-    Shared Function Dialogs(act As Action) As List(Of String)
+    ' Clicks the button while a timer closes each modal window the click opens; gives back the
+    ' title, message box text and list rows each showed.
+    Shared Function Click(f As Form, button As String) As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   Dim msg = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                   Dim rows = f.Controls.OfType(Of ListView).SelectMany(Function(lv) lv.Items.Cast(Of ListViewItem)) _
+                               For Each d In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   Dim msg = d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                   Dim rows = d.Controls.OfType(Of ListView).SelectMany(Function(lv) lv.Items.Cast(Of ListViewItem)) _
                                        .Select(Function(i) i.Text & " " & i.SubItems(1).Text)
-                                   seen.Add(f.Text & "|" & If(msg Is Nothing, "", msg.GetValue(f)) & "|" & String.Join(";", rows))
-                                   f.Close()
+                                   seen.Add(d.Text & "|" & If(msg Is Nothing, "", msg.GetValue(d)) & "|" & String.Join(";", rows))
+                                   d.Close()
                                Next
                            End Sub
         t.Start()
         Try
-            act()
+            Ctl(Of Button)(f, button).PerformClick()
         Finally
             t.Dispose()
         End Try
@@ -122,14 +122,14 @@ Public Class ZkiTests
         Try
             Dim f = Shown()
             Ctl(Of TextBox)(f, "txtZaporka").Text = "kriva"
-            Ctl(Of Button)(f, "Button1").PerformClick()
+            Assert.Empty(Click(f, "Button1"))
             Assert.Equal("Certifikat nije učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
             Assert.Equal(Drawing.Color.Red, Ctl(Of Label)(f, "lblCertStatus").BackColor)
             Ctl(Of TextBox)(f, "txtZaporka").Text = "lozinka"
-            Ctl(Of Button)(f, "Button1").PerformClick()
+            Assert.Empty(Click(f, "Button1"))
             Assert.Equal("Certifikat učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
             Assert.True(Ctl(Of Button)(f, "btnZKI").Enabled)
-            Ctl(Of Button)(f, "Button1").PerformClick()
+            Assert.Empty(Click(f, "Button1"))
             Assert.Equal("Certifikat već učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
         Finally
             File.Delete(beside)
@@ -140,7 +140,7 @@ Public Class ZkiTests
     Public Sub Z2_MissingFileNamesItsPath()
         Dim f = Shown()
         Ctl(Of TextBox)(f, "txtCertName").Text = "NEMA"
-        Dim seen = Dialogs(Sub() Ctl(Of Button)(f, "Button1").PerformClick())
+        Dim seen = Click(f, "Button1")
         Assert.Equal({"CERT FILE NE POSTOJI|" & Prog & "\NEMA.pfx|"}, seen)
     End Sub
 
@@ -148,7 +148,7 @@ Public Class ZkiTests
     Public Sub Z3_RemoveTakesCertificateOut()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         Dim f = Shown()
-        Ctl(Of Button)(f, "Button2").PerformClick()
+        Assert.Empty(Click(f, "Button2"))
         Assert.Equal("Certifikat maknut u store-a", Ctl(Of Label)(f, "lblCertStatus").Text)
         Assert.False(Ctl(Of Button)(f, "btnZKI").Enabled)
         Assert.Equal(0, Potpisivanje.ListaCertifikataUstoru().Count)
@@ -160,10 +160,10 @@ Public Class ZkiTests
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         Dim f = Shown()
         Ctl(Of TextBox)(f, "txtOIB").Text = "11111111111"
-        Assert.Equal({"????|OIB iz certifikata nije jednak OIB-u|"}, Dialogs(Sub() Ctl(Of Button)(f, "btnZKI").PerformClick()))
+        Assert.Equal({"????|OIB iz certifikata nije jednak OIB-u|"}, Click(f, "btnZKI"))
         Assert.Equal("Verzija dobivanja ZKI 1", Ctl(Of Label)(f, "lblZKI1").Text)
         Ctl(Of TextBox)(f, "txtOIB").Text = OIB
-        Ctl(Of Button)(f, "btnZKI").PerformClick()
+        Assert.Empty(Click(f, "btnZKI"))
         Dim zki = OpensslZki("FISKAL 1", OIB & Datum & "111125.00")
         Assert.Matches("^[0-9a-f]{32}$", zki)
         Assert.Equal(zki, Ctl(Of Label)(f, "lblZKI1").Text)
@@ -175,7 +175,7 @@ Public Class ZkiTests
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 2"), "lozinka")
         Dim expiry = Function(cn As String) New X509Certificate2(Path.Combine(Tmp, cn & ".pem")).NotAfter.ToShortDateString()
-        Dim seen = Dialogs(Sub() Ctl(Of Button)(Shown(), "Button3").PerformClick())
+        Dim seen = Click(Shown(), "Button3")
         Assert.Single(seen)
         Assert.Equal({"FISKAL 1 " & expiry("FISKAL 1"), "FISKAL 2 " & expiry("FISKAL 2")}, seen(0).Split("|"c)(2).Split(";"c).OrderBy(Function(s) s))
     End Sub

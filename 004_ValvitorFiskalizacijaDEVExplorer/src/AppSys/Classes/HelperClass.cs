@@ -69,6 +69,9 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes
             // UseShellExecute hands the address to the shell, which opens it in the default
             // browser.
             System.Diagnostics.ProcessStartInfo oProInfo = new System.Diagnostics.ProcessStartInfo() { UseShellExecute = true, FileName = sURL, WindowStyle = System.Diagnostics.ProcessWindowStyle.Normal };
+            // Mono's shell execute never reaches xdg-open, so there the address goes to xdg-open itself.
+            if (Environment.OSVersion.Platform == PlatformID.Unix)
+                oProInfo = new System.Diagnostics.ProcessStartInfo("xdg-open", sURL) { UseShellExecute = false };
             System.Diagnostics.Process.Start(oProInfo);
         }
     }
