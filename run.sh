@@ -30,6 +30,7 @@ case "$1" in
     app=002_ValvitorFiskalizacijaDEVSysTray/src/bin/Debug/net48/ValvitorFiskalizacijaDEVSysTray.exe
     if [ -n "$DISPLAY" ]; then mono "$app"
     else xvfb-run -a -s "-screen 0 1280x1024x24" sh -c "trayer --edge top --align right --widthtype pixel --width 200 --heighttype pixel --height 32 & sleep 1; mono $app"; fi ;;
+  explorer) on_display mono 004_ValvitorFiskalizacijaDEVExplorer/src/bin/Debug/net48/Valvitor.FiskalizacijaDEV.Explorer.exe ;;
   cis) mono stubs/CisServer/bin/Debug/net48/CisServer.exe "${2:?usage: $0 cis <port>}" ;;
-  *) echo "usage: $0 build|test|zki|systray|cis <port>"; exit 2 ;;
+  *) echo "usage: $0 build|test|zki|systray|explorer|cis <port>"; exit 2 ;;
 esac
