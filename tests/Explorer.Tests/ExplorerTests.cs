@@ -1,5 +1,6 @@
 using System;
 using System.Collections;
+using System.Collections.Concurrent;
 using System.Collections.Generic;
 using System.Configuration;
 using System.Diagnostics;
@@ -13,7 +14,6 @@ using System.Runtime.ExceptionServices;
 using System.Security.Cryptography;
 using System.Threading;
 using System.Windows.Forms;
-using System.Xml;
 using DevExpress.XtraBars;
 using DevExpress.XtraEditors;
 using FiskalizacijaDEVcf.FiskalizacijaDEVcf.CertAPI;
@@ -55,12 +55,7 @@ namespace Explorer.Tests
             Write(Dir);
         }
 
-        public static string Temp()
-        {
-            string dir = Path.Combine(Path.GetTempPath(), "explorer-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(dir);
-            return dir;
-        }
+        public static string Temp() { return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "explorer-" + Guid.NewGuid().ToString("N"))).FullName; }
 
         private static string El(string name, string value) { return "<tns:" + name + ">" + value + "</tns:" + name + ">"; }
 
@@ -116,36 +111,48 @@ namespace Explorer.Tests
             this.files = files;
         }
 
-        private static T Field<T>(object o, string name)
-        {
-            return (T)o.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance).GetValue(o);
-        }
+        private const BindingFlags Any = BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Static | BindingFlags.Instance;
 
-        private static void Set(object o, string name, object value)
-        {
-            o.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).SetValue(o, value);
-        }
+        private static T Field<T>(object o, string name) { return (T)o.GetType().GetField(name, Any).GetValue(o); }
+
+        private static void Set(object o, string name, object value) { o.GetType().GetField(name, Any).SetValue(o, value); }
 
         private static object Call(object o, string name, params object[] args)
         {
-            Type type = o as Type ?? o.GetType();
-            return type.GetMethod(name, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Static | BindingFlags.Instance).Invoke(o is Type ? null : o, args);
+            return (o as Type ?? o.GetType()).GetMethod(name, Any).Invoke(o is Type ? null : o, args);
         }
 
-        /// <summary>Runs the body on a thread of its own with a WinForms context, as the program's.</summary>
-        private static void Ui(Action body)
+        private static readonly BlockingCollection<Action> Work = new BlockingCollection<Action>();
+
+        /// <summary>
+        /// One thread with a WinForms context runs every test's windows, as the program's own thread
+        /// (Mono's WinForms context posts to the thread that first made one).
+        /// </summary>
+        static ExplorerTests()
         {
-            Exception error = null;
             Thread thread = new Thread(() =>
             {
                 SynchronizationContext.SetSynchronizationContext(new WindowsFormsSynchronizationContext());
-                try { body(); }
-                catch (Exception e) { error = e; }
-                foreach (Form f in Application.OpenForms.Cast<Form>().OrderBy(f => f.IsMdiChild ? 0 : 1).ToList()) f.Dispose();
-            });
+                foreach (Action action in Work.GetConsumingEnumerable()) action();
+            }) { IsBackground = true };
             thread.SetApartmentState(ApartmentState.STA);
             thread.Start();
-            thread.Join();
+        }
+
+        private static void Ui(Action body)
+        {
+            Exception error = null;
+            using (ManualResetEventSlim done = new ManualResetEventSlim())
+            {
+                Work.Add(() =>
+                {
+                    try { body(); }
+                    catch (Exception e) { error = e; }
+                    foreach (Form f in Application.OpenForms.Cast<Form>().OrderBy(f => f.IsMdiChild ? 0 : 1).ToList()) f.Dispose();
+                    done.Set();
+                });
+                done.Wait();
+            }
             if (error != null) ExceptionDispatchInfo.Capture(error is TargetInvocationException ? error.InnerException : error).Throw();
         }
 
@@ -200,18 +207,16 @@ namespace Explorer.Tests
             All(dialog).OfType<Button>().First(b => b.Text == button).PerformClick();
         }
 
-        private static frmMain Main()
+        private static frmMain Main(string folder = null)
         {
             frmMain main = new frmMain();
             main.Show();
+            if (folder != null) Set(main, "currentFolder", folder);
             Application.DoEvents();
             return main;
         }
 
-        private static void Click(frmMain main, string item)
-        {
-            Field<BarItem>(main, item).PerformClick();
-        }
+        private static void Click(frmMain main, string item) { Field<BarItem>(main, item).PerformClick(); }
 
         /// <summary>Starts a load, which shows the progress bar, and waits until the bar is hidden again.</summary>
         private static void Load(frmMain main, Action start)
@@ -222,15 +227,11 @@ namespace Explorer.Tests
             Pump(() => progress.Visibility == BarItemVisibility.Never);
         }
 
-        private static void LoadFolder(frmMain main, string dir)
-        {
-            Load(main, () => Call(main, "ProcessFolderName", dir));
-        }
+        private static void LoadFolder(frmMain main, string dir) { Load(main, () => Call(main, "ProcessFolderName", dir)); }
 
-        private static string Id(object row)
-        {
-            return (string)row.GetType().GetProperty("IdPoruke").GetValue(row);
-        }
+        private static void LoadFile(frmMain main, string file) { Load(main, () => Call(main, "ProcessFilesName", new object[] { new[] { file } })); }
+
+        private static string Id(object row) { return (string)row.GetType().GetProperty("IdPoruke").GetValue(row); }
 
         /// <summary>Each tab's kind and the IdPoruke of its rows, as its grid shows them.</summary>
         private static Dictionary<string, string> Tabs(frmMain main)
@@ -245,10 +246,7 @@ namespace Explorer.Tests
             return tabs;
         }
 
-        private static void AssertAllKinds(frmMain main)
-        {
-            Assert.Equal(Files.Kinds.Where(k => k[1] != null).ToDictionary(k => k[1], k => k[2]), Tabs(main));
-        }
+        private static void AssertAllKinds(frmMain main) { Assert.Equal(Files.Kinds.Where(k => k[1] != null).ToDictionary(k => k[1], k => k[2]), Tabs(main)); }
 
         [Fact]
         public void E1_ClosingSavesPlaceSizeAndFolderForTheNextStart()
@@ -274,8 +272,7 @@ namespace Explorer.Tests
         {
             Ui(() =>
             {
-                frmMain main = Main();
-                Set(main, "currentFolder", files.Dir);
+                frmMain main = Main(files.Dir);
                 string names = string.Join(" ", Files.Kinds.Select(k => "\"" + k[0] + "\""));
                 Load(main, () => Dialogs(() => Click(main, "barOpenFile"), f => Choose(f, names, 0, "Open")));
                 AssertAllKinds(main);
@@ -289,8 +286,7 @@ namespace Explorer.Tests
         {
             Ui(() =>
             {
-                frmMain main = Main();
-                Set(main, "currentFolder", files.Dir);
+                frmMain main = Main(files.Dir);
                 Load(main, () => Dialogs(() => Click(main, "barOpenFolder"), f => All(f).OfType<Button>().First(b => b.Text == "OK").PerformClick()));
                 AssertAllKinds(main);
                 Assert.False(Field<bool>(main, "isOpenedFile"));
@@ -303,8 +299,7 @@ namespace Explorer.Tests
             Ui(() =>
             {
                 string dir = Files.Write(Files.Temp());
-                frmMain main = Main();
-                Set(main, "currentFolder", dir);
+                frmMain main = Main(dir);
                 Load(main, () => Click(main, "barRefresh"));
                 AssertAllKinds(main);
 
@@ -350,7 +345,7 @@ namespace Explorer.Tests
             {
                 string dir = Files.Temp();
                 frmMain main = Main();
-                Load(main, () => Call(main, "ProcessFilesName", new object[] { new[] { Path.Combine(files.Dir, "rz.xml") } }));
+                LoadFile(main, Path.Combine(files.Dir, "rz.xml"));
                 string[][] exports = { new[] { "btnExportExcel", "1", "a.xlsx" }, new[] { "btnExportExcel", "2", "a.xls" }, new[] { "btnExportPDF", "1", "a.pdf" }, new[] { "btnExportWord", "2", "a.rtf" } };
                 foreach (string[] e in exports)
                     Dialogs(() => Click(main, e[0]), f => Choose(f, Path.Combine(dir, e[2]), int.Parse(e[1]), "Save"));
@@ -369,17 +364,14 @@ namespace Explorer.Tests
             Ui(() =>
             {
                 frmMain main = Main();
-                Load(main, () => Call(main, "ProcessFilesName", new object[] { new[] { Path.Combine(files.Dir, "rz.xml") } }));
-                int pages = 0;
-                string first = null;
-                Dialogs(() => Click(main, "btnPrintReview"), f =>
+                LoadFile(main, Path.Combine(files.Dir, "rz.xml"));
+                List<string> seen = Dialogs(() => Click(main, "btnPrintReview"), f =>
                 {
-                    pages = ((frmPrint)f).printControl1.PageCount;
-                    first = ((frmPrint)f).printControl1.PrintingSystem.Document.Rows[0][0];
+                    Assert.Equal(1, ((frmPrint)f).printControl1.PageCount);
+                    Assert.Equal("RZ", ((frmPrint)f).printControl1.PrintingSystem.Document.Rows[0][0]);
                     f.Close();
                 });
-                Assert.Equal(1, pages);
-                Assert.Equal("RZ", first);
+                Assert.Single(seen);
             });
         }
 
@@ -393,7 +385,7 @@ namespace Explorer.Tests
             Ui(() =>
             {
                 frmMain main = Main();
-                Load(main, () => Call(main, "ProcessFilesName", new object[] { new[] { Path.Combine(files.Dir, "rzs.xml") } }));
+                LoadFile(main, Path.Combine(files.Dir, "rzs.xml"));
                 string zki = null, after = null;
                 List<string> seen = Dialogs(() => Click(main, "barZki"), f =>
                 {
@@ -415,37 +407,23 @@ namespace Explorer.Tests
         {
             TcpListener tcp = new TcpListener(IPAddress.Loopback, 0);
             tcp.Start();
-            string url = string.Format("http://127.0.0.1:{0}/", ((IPEndPoint)tcp.LocalEndpoint).Port);
+            int port = ((IPEndPoint)tcp.LocalEndpoint).Port;
             tcp.Stop();
-            HttpListener listener = new HttpListener();
-            listener.Prefixes.Add(url);
-            listener.Start();
-            new Thread(() =>
+            new Thread(() => CisServer.Program.Main(new[] { port.ToString() })) { IsBackground = true }.Start();
+            Settings["CisUrl"] = "http://127.0.0.1:" + port + "/";
+            Ui(() =>
             {
-                HttpListenerContext context = listener.GetContext();
-                XmlDocument request = new XmlDocument() { PreserveWhitespace = true };
-                request.Load(context.Request.InputStream);
-                byte[] answer = System.Text.Encoding.UTF8.GetBytes(CisServer.Program.Obradi(request));
-                context.Response.OutputStream.Write(answer, 0, answer.Length);
-                context.Response.Close();
-            }) { IsBackground = true }.Start();
-            Settings["CisUrl"] = url;
-            try
-            {
-                Ui(() =>
+                string answer = null;
+                Dialogs(() => Click(Main(), "barEcho"), f =>
                 {
-                    string answer = null;
-                    Dialogs(() => Click(Main(), "barEcho"), f =>
-                    {
-                        Field<TextEdit>(f, "txtPoruka").Text = "halo <čćž>";
-                        Field<SimpleButton>(f, "btnSend").PerformClick();
-                        answer = Field<TextEdit>(f, "txtOdgovor").Text;
-                        f.Close();
-                    });
-                    Assert.Equal("halo <čćž>", answer);
+                    Field<TextEdit>(f, "txtPoruka").Text = "halo <čćž>";
+                    Pump(() => { try { new TcpClient("127.0.0.1", port).Close(); return true; } catch (SocketException) { return false; } });
+                    Field<SimpleButton>(f, "btnSend").PerformClick();
+                    answer = Field<TextEdit>(f, "txtOdgovor").Text;
+                    f.Close();
                 });
-            }
-            finally { listener.Close(); }
+                Assert.Equal("halo <čćž>", answer);
+            });
         }
 
         [Fact]
@@ -482,7 +460,7 @@ namespace Explorer.Tests
             {
                 string text = null;
                 Dialogs(() => Click(Main(), "barAbout"), f => { text = string.Join(" ", All(f).OfType<LabelControl>().Select(l => l.Text)); f.Close(); });
-                Assert.Contains(Application.ProductName, text);
+                Assert.Contains(typeof(frmMain).Assembly.GetName().Name, text);
                 Assert.Contains(typeof(frmMain).Assembly.GetName().Version.ToString(), text);
             });
         }
@@ -527,7 +505,7 @@ namespace Explorer.Tests
                     Pump(() => !ribbon.Enabled);
 
                     object manager = Field<object>(main, "xtraTabbedMdiManager1");
-                    ((Delegate)typeof(UpdateController).GetField("UpdateStarting", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(controller))
+                    ((Delegate)typeof(UpdateController).GetField("UpdateStarting", Any).GetValue(controller))
                         .DynamicInvoke(controller, new UpdateStartingEventArgs());
                     Assert.Null(Field<object>(main, "xtraTabbedMdiManager1"));
                     Assert.Null(manager.GetType().GetProperty("MdiParent").GetValue(manager));
@@ -575,7 +553,7 @@ namespace Explorer.Tests
         public void CheckOib_AcceptsOnlyTheCertificatesOib()
         {
             Type helper = typeof(frmMain).Assembly.GetType("Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes.HelperClass");
-            FieldInfo certifikat = helper.GetField("Certifikat", BindingFlags.NonPublic | BindingFlags.Static);
+            FieldInfo certifikat = helper.GetField("Certifikat", Any);
             certifikat.SetValue(null, Potpisivanje.DohvatiCertifikat("FISKAL 1"));
             Assert.True((bool)Call(helper, "CheckOib", Files.Oib));
             Assert.False((bool)Call(helper, "CheckOib", "99999999999"));
