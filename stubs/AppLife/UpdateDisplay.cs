@@ -17,8 +17,9 @@ namespace Kjs.AppLife.Update.Controller
 
         public UpdateDisplay()
         {
-            var flow = new FlowLayoutPanel { Dock = DockStyle.Fill };
-            flow.Controls.AddRange(new Control[] { checkLink, status, applyLink });
+            // One row, the links first, so that a long status is cut rather than wrapping a link out of view.
+            var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = false };
+            flow.Controls.AddRange(new Control[] { checkLink, applyLink, status });
             foreach (Control c in flow.Controls) c.Margin = new Padding(1);
             Controls.Add(flow);
             checkLink.LinkClicked += (s, e) =>
