@@ -160,7 +160,7 @@ namespace Valvitor.FiskalizacijaDEV.SysTray
         void cis_SoapMessageSending(object sender, CentralniInformacijskiSustavEventArgs e)
         {
             Cursor.Current = Cursors.WaitCursor;
-            stopWatch.Start();
+            stopWatch.Restart();
             // Pumps pending window messages so the wait cursor can show while the send is still
             // running inside the click handler. The button was disabled beforehand so that it
             // cannot start a second send during this pumping.
@@ -174,8 +174,7 @@ namespace Valvitor.FiskalizacijaDEV.SysTray
             btnPosalji.Enabled = true;
             lblVrijeme.Text = string.Format("Vrijeme: {0} s", stopWatch.Elapsed.TotalSeconds);
             Application.DoEvents();
-            // Elapsed must be read before Reset. The stopwatch is a field shared by every send,
-            // and Start adds to any time already on it.
+            // Elapsed must be read before Reset. The stopwatch is a field shared by every send.
             stopWatch.Reset();
             Cursor.Current = Cursors.Default;
         }

@@ -27,6 +27,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         private BackgroundWorker _worker = new BackgroundWorker();
 
         private string[] currentFileNames;
+        private string[] pendingFileArray;
         private string currentFolder;
 
         private bool isOpenedFile = false;
@@ -164,6 +165,13 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         {
             barProgress.EditValue = 0;
             barProgress.Visibility = DevExpress.XtraBars.BarItemVisibility.Never;
+
+            if (pendingFileArray != null)
+            {
+                string[] fileArray = pendingFileArray;
+                pendingFileArray = null;
+                ProcessFilesName(fileArray);
+            }
         }
 
 
@@ -254,12 +262,17 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
 
         private void ProcessFilesName(string[] fileArray)
         {
+            // A load asked for while another still runs starts when that one ends.
+            if (_worker.IsBusy)
+            {
+                pendingFileArray = fileArray;
+                return;
+            }
+
             repositoryItemProgressBar1.Minimum = 0;
             repositoryItemProgressBar1.Maximum = fileArray.Length;
 
             barProgress.Visibility = DevExpress.XtraBars.BarItemVisibility.Always;
-            // BackgroundWorker throws InvalidOperationException if a previous load is still
-            // running.
             _worker.RunWorkerAsync(fileArray);
         }
 
@@ -321,6 +334,9 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
                 // it was at this moment.
                 link.CreateDocument();
                 frm.ShowDialog();
+                frm.Dispose();
+                link.Dispose();
+                ps.Dispose();
             }
         }
 

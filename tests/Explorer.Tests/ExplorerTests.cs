@@ -313,6 +313,11 @@ namespace Explorer.Tests
                 Set(main, "currentFileNames", new[] { Path.Combine(dir, "rz.xml") });
                 Load(main, () => Click(main, "barRefresh"));
                 Assert.Equal(new[] { "RacunZahtjev" }, Tabs(main).Keys);
+
+                // A refresh while a load still runs is read once that load ends.
+                Set(main, "isOpenedFile", false);
+                Load(main, () => { Click(main, "barRefresh"); File.WriteAllText(Path.Combine(dir, "rz3.xml"), Files.Racun("RZ3", false)); Click(main, "barRefresh"); });
+                Assert.Equal("RZ,RZ2,RZ3", Tabs(main)["RacunZahtjev"]);
             });
         }
 
@@ -558,6 +563,10 @@ namespace Explorer.Tests
             Assert.True((bool)Call(helper, "CheckOib", Files.Oib));
             Assert.False((bool)Call(helper, "CheckOib", "99999999999"));
             Assert.False((bool)Call(helper, "CheckOib", Files.Oib.Substring(1)));
+            // A comma in the organisation quotes its value in the name.
+            files.Openssl("req -x509 -newkey rsa:2048 -nodes -days 30 -keyout comma.key -out comma.pem -subj \"/C=HR/O=FIRMA, D.O.O. HR" + Files.Oib + "/CN=FISKAL 1\"");
+            certifikat.SetValue(null, new System.Security.Cryptography.X509Certificates.X509Certificate2(Path.Combine(files.Dir, "comma.pem")));
+            Assert.True((bool)Call(helper, "CheckOib", Files.Oib));
             certifikat.SetValue(null, null);
             Assert.Equal("", Call(helper, "DohvatiOibIzCertifikata"));
             Assert.False((bool)Call(helper, "CheckOib", ""));

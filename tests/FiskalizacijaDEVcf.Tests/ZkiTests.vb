@@ -29,6 +29,8 @@ Public Class ZkiTests
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Directory.Delete(Tmp, True)
         MakePfx("FISKAL 1", 365)
         MakePfx("FISKAL 2", 400)
+        MakePfx("FISKAL 3", 30, "FIRMA D.O.O.")
+        MakePfx("FISKAL 4", 30, "FIRMA, D.O.O. HR" & OIB)
         File.WriteAllText(Path.Combine(Tmp, "nije.pfx"), "not PKCS#12")
     End Sub
 
@@ -51,10 +53,10 @@ Public Class ZkiTests
         End Using
     End Sub
 
-    Shared Sub MakePfx(cn As String, days As Integer)
+    Shared Sub MakePfx(cn As String, days As Integer, Optional org As String = "FIRMA D.O.O. HR" & OIB)
         Directory.CreateDirectory(Tmp)
         Ssl("req", "-x509", "-newkey", "rsa:2048", "-nodes", "-keyout", cn & ".key", "-out", cn & ".pem", "-days", days.ToString(),
-            "-subj", "/C=HR/O=FIRMA D.O.O. HR" & OIB & "/L=ZAGREB/CN=" & cn)
+            "-subj", "/C=HR/O=" & org & "/L=ZAGREB/CN=" & cn)
         Ssl("pkcs12", "-export", "-in", cn & ".pem", "-inkey", cn & ".key", "-out", cn & ".pfx", "-passout", "pass:lozinka",
             "-certpbe", "PBE-SHA1-3DES", "-keypbe", "PBE-SHA1-3DES", "-macalg", "sha1")
     End Sub
@@ -174,10 +176,12 @@ Public Class ZkiTests
     Public Sub Z5_ListShowsNameAndExpiryOfEach()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 2"), "lozinka")
+        ' An organisation without the HR prefix leaves out neither that certificate nor the rest.
+        PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 3"), "lozinka")
         Dim expiry = Function(cn As String) New X509Certificate2(Path.Combine(Tmp, cn & ".pem")).NotAfter.ToShortDateString()
         Dim seen = Click(Shown(), "Button3")
         Assert.Single(seen)
-        Assert.Equal({"FISKAL 1 " & expiry("FISKAL 1"), "FISKAL 2 " & expiry("FISKAL 2")}, seen(0).Split("|"c)(2).Split(";"c).OrderBy(Function(s) s))
+        Assert.Equal({"FISKAL 1 " & expiry("FISKAL 1"), "FISKAL 2 " & expiry("FISKAL 2"), "FISKAL 3 " & expiry("FISKAL 3")}, seen(0).Split("|"c)(2).Split(";"c).OrderBy(Function(s) s))
     End Sub
 
     <Fact>
@@ -188,6 +192,13 @@ Public Class ZkiTests
                      {p.Drzava, p.Firma, p.OIB, p.Grad, p.CertName, p.IssuerDrzava, p.IssuerFirma})
         Assert.Equal(OIB, Potpisivanje.DohvatiOIBizCertifikata("FISKAL 1"))
         Assert.Equal("", Potpisivanje.DohvatiOIBizCertifikata("FISKAL 9"))
+        ' A comma in the organisation stays in the company name, and no HR prefix leaves the OIB empty.
+        PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 4"), "lozinka")
+        p = Potpisivanje.PodaciCertifikata("FISKAL 4")
+        Assert.Equal({"FIRMA, D.O.O. ", OIB, "FISKAL 4"}, {p.Firma, p.OIB, p.CertName})
+        PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 3"), "lozinka")
+        p = Potpisivanje.PodaciCertifikata("FISKAL 3")
+        Assert.Equal({"FIRMA D.O.O.", "", "ZAGREB", "FISKAL 3"}, {p.Firma, p.OIB, p.Grad, p.CertName})
     End Sub
 
     <Fact>

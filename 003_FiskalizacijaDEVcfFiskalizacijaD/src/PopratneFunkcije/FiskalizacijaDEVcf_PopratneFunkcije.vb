@@ -73,13 +73,12 @@ Namespace PopratneFunkcije
                 While certifikatEnumerator.MoveNext()
                     cert = certifikatEnumerator.Current
                     Dim podaci As New CertPodaci.CertPodaci
-                    ' parsiranje cert.Subject
-                    temp = cert.GetName.Split(","c)
+                    ' parsiranje cert.Subject, in the order of GetName with "; " between entries and no
+                    ' quotes, so a value that holds a comma stays whole.
+                    temp = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
                     For Each istemp As String In temp
-                        ' Any component shorter than two characters after trimming makes Substring
-                        ' throw and stops the loop. A comma inside a quoted value also splits it
-                        ' into separate parts.
-                        data = istemp.TrimStart().Substring(0, 2)
+                        ' A component shorter than two characters after trimming matches no case.
+                        data = Left(istemp.TrimStart(), 2)
 
                         Select Case data
                             Case "C="
@@ -92,10 +91,9 @@ Namespace PopratneFunkcije
                                 ' and everything after that "HR" as the OIB. For example, "
                                 ' O=FIRMA D.O.O. HR12345678901" gives Firma "FIRMA D.O.O. "
                                 ' (trailing space kept) and OIB "12345678901". With no "HR" the
-                                ' length is negative and Substring throws, which ends the whole
-                                ' certificate loop.
-                                podaci.Firma = istemp.Substring(3, istemp.LastIndexOf("HR") - 3)
-                                podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
+                                ' whole value is the company and the OIB stays empty.
+                                podaci.Firma = istemp.Substring(3, If(istemp.LastIndexOf("HR") < 0, istemp.Length, istemp.LastIndexOf("HR")) - 3)
+                                If istemp.LastIndexOf("HR") >= 0 Then podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
                             Case "L="
                                 podaci.Grad = istemp.Substring(3)
                             Case "CN"
@@ -104,9 +102,9 @@ Namespace PopratneFunkcije
                     Next
 
                     ' parsiranje cert.Issuer
-                    temp = cert.GetIssuerName().Split(","c)
+                    temp = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
                     For Each istemp As String In temp
-                        data = istemp.TrimStart().Substring(0, 2)
+                        data = Left(istemp.TrimStart(), 2)
 
                         Select Case data
                             Case "C="
@@ -156,16 +154,16 @@ Namespace PopratneFunkcije
                     If cert.GetName().Contains(String.Format("CN={0}", certificateSubject.ToUpper())) Then
 
                         ' parsiranje cert.Subject
-                        temp = cert.GetName.Split(","c)
+                        temp = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
                         For Each istemp As String In temp
-                            data = istemp.TrimStart().Substring(0, 2)
+                            data = Left(istemp.TrimStart(), 2)
 
                             Select Case data
                                 Case "C="
                                     podaci.Drzava = istemp.Substring(2)
                                 Case "O="
-                                    podaci.Firma = istemp.Substring(3, istemp.LastIndexOf("HR") - 3)
-                                    podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
+                                    podaci.Firma = istemp.Substring(3, If(istemp.LastIndexOf("HR") < 0, istemp.Length, istemp.LastIndexOf("HR")) - 3)
+                                    If istemp.LastIndexOf("HR") >= 0 Then podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
                                 Case "L="
                                     podaci.Grad = istemp.Substring(3)
                                 Case "CN"
@@ -174,9 +172,9 @@ Namespace PopratneFunkcije
                         Next
 
                         ' parsiranje cert.Issuer
-                        temp = cert.GetIssuerName().Split(","c)
+                        temp = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
                         For Each istemp As String In temp
-                            data = istemp.TrimStart().Substring(0, 2)
+                            data = Left(istemp.TrimStart(), 2)
 
                             Select Case data
                                 Case "C="
@@ -281,6 +279,8 @@ Namespace PopratneFunkcije
                 Return sBuilder.ToString()
             Catch e As Exception
                 Return Nothing
+            Finally
+                hasher.Dispose()
             End Try
         End Function
 

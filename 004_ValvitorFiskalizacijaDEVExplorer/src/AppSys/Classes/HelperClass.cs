@@ -29,9 +29,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes
                 {
                     System.Security.Cryptography.X509Certificates.X500DistinguishedName x500DistinguishedName = new System.Security.Cryptography.X509Certificates.X500DistinguishedName(Certifikat.SubjectName);
 
-                    // Splitting on commas also splits quoted values that contain commas, so an
-                    // entry's last 11 characters may come from a fragment.
-                    string[] x500Distingvishanami = x500DistinguishedName.Name.Split(',');
+                    // One entry a line and no quotes, so a value that holds a comma stays whole.
+                    string[] x500Distingvishanami = x500DistinguishedName.Decode(X500DistinguishedNameFlags.UseNewLines | X500DistinguishedNameFlags.DoNotUseQuotes).Split('\r', '\n');
                     foreach (string x500DistingvishanItem in x500Distingvishanami)
                     {
                         if (x500DistingvishanItem.Trim().StartsWith("O="))
@@ -72,7 +71,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes
             // Mono's shell execute never reaches xdg-open, so there the address goes to xdg-open itself.
             if (Environment.OSVersion.Platform == PlatformID.Unix)
                 oProInfo = new System.Diagnostics.ProcessStartInfo("xdg-open", sURL) { UseShellExecute = false };
-            System.Diagnostics.Process.Start(oProInfo);
+            using (System.Diagnostics.Process.Start(oProInfo)) { }
         }
     }
 }
