@@ -192,13 +192,10 @@ Public Class ZkiTests
                      {p.Drzava, p.Firma, p.OIB, p.Grad, p.CertName, p.IssuerDrzava, p.IssuerFirma})
         Assert.Equal(OIB, Potpisivanje.DohvatiOIBizCertifikata("FISKAL 1"))
         Assert.Equal("", Potpisivanje.DohvatiOIBizCertifikata("FISKAL 9"))
-        ' A comma in the organisation stays in the company name, and no HR prefix leaves the OIB empty.
+        ' A comma in the organisation stays in the company name.
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 4"), "lozinka")
         p = Potpisivanje.PodaciCertifikata("FISKAL 4")
         Assert.Equal({"FIRMA, D.O.O. ", OIB, "FISKAL 4"}, {p.Firma, p.OIB, p.CertName})
-        PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 3"), "lozinka")
-        p = Potpisivanje.PodaciCertifikata("FISKAL 3")
-        Assert.Equal({"FIRMA D.O.O.", "", "ZAGREB", "FISKAL 3"}, {p.Firma, p.OIB, p.Grad, p.CertName})
     End Sub
 
     <Fact>

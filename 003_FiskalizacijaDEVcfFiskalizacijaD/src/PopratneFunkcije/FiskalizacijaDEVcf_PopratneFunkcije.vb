@@ -84,7 +84,7 @@ Namespace PopratneFunkcije
                             Case "C="
                                 ' The country is expected first in the name with no leading space,
                                 ' so only "C=" is skipped. The other offsets of 3 and 4 assume the
-                                ' ", " separator left a leading space.
+                                ' "; " separator left a leading space.
                                 podaci.Drzava = istemp.Substring(2)
                             Case "O="
                                 ' Takes the text between " O=" and the last "HR" as the company
