@@ -118,7 +118,7 @@ Public Module PomocneFunkcije
        Try
            ' Shadows the module constant because CertOpenStore takes the provider as a
            ' pointer-sized value.
-           Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(10)
+           Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(Win32.CERT_STORE_PROV_SYSTEM)
            certStore = CertOpenStore(CERT_STORE_PROV_SYSTEM, 0, IntPtr.Zero, CERT_SYSTEM_STORE_CURRENT_USER, CERT_STORE_NAME)
 
            If certStore <> IntPtr.Zero Then
@@ -267,25 +267,25 @@ Public Module PomocneFunkcije
 
    ''' <summary>
    ''' Returns Nothing when the file does not exist. An empty file gives a zero-length array, since
-   ''' templen - 1 is -1. A file over Int32.MaxValue bytes makes CInt throw OverflowException.
+   ''' fileLength - 1 is -1. A file over Int32.MaxValue bytes makes CInt throw OverflowException.
    ''' </summary>
    Public Function GetFile(ByVal filename As String) As Byte()
        GetFile = Nothing
 
        If System.IO.File.Exists(filename) = True Then
-           Dim tokenStream As System.IO.Stream
-           tokenStream = New System.IO.FileStream(filename, IO.FileMode.Open)
+           Dim fileStream As System.IO.Stream
+           fileStream = New System.IO.FileStream(filename, IO.FileMode.Open)
 
-           Dim templen As Integer
-           templen = CInt(tokenStream.Length)
+           Dim fileLength As Integer
+           fileLength = CInt(fileStream.Length)
 
-           Dim decodedtoken(templen - 1) As Byte
-           tokenStream.Seek(CLng(0), IO.SeekOrigin.Begin)
+           Dim fileData(fileLength - 1) As Byte
+           fileStream.Seek(0, IO.SeekOrigin.Begin)
 
-           tokenStream.Read(decodedtoken, 0, templen)
-           tokenStream.Close()
+           fileStream.Read(fileData, 0, fileLength)
+           fileStream.Close()
 
-           GetFile = decodedtoken
+           GetFile = fileData
 
        End If
    End Function
@@ -302,7 +302,7 @@ Public Module PomocneFunkcije
 
         Try
 
-            Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(10)
+            Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(Win32.CERT_STORE_PROV_SYSTEM)
             hCertStore = CertOpenStore(CERT_STORE_PROV_SYSTEM, 0, IntPtr.Zero, CERT_SYSTEM_STORE_CURRENT_USER, CERT_STORE_NAME)
 
             If hCertStore <> IntPtr.Zero Then
@@ -375,7 +375,7 @@ Public Module PomocneFunkcije
                         result = False
 
                     Else
-                        Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(10)
+                        Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(Win32.CERT_STORE_PROV_SYSTEM)
                         certStore = CertOpenStore(CERT_STORE_PROV_SYSTEM, 0, IntPtr.Zero, CERT_SYSTEM_STORE_CURRENT_USER, CERT_STORE_NAME)
 
                         If certStore = IntPtr.Zero Then
@@ -443,7 +443,7 @@ Public Module PomocneFunkcije
 
         Try
 
-            Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(10)
+            Dim CERT_STORE_PROV_SYSTEM As IntPtr = New IntPtr(Win32.CERT_STORE_PROV_SYSTEM)
             certStore = CertOpenStore(CERT_STORE_PROV_SYSTEM, 0, IntPtr.Zero, CERT_SYSTEM_STORE_CURRENT_USER, CERT_STORE_NAME)
 
             If certStore <> IntPtr.Zero Then
