@@ -23,10 +23,10 @@ Partial Class frmZKItest
         Me.mainMenu1 = New System.Windows.Forms.MainMenu
         Me.btnZKI = New System.Windows.Forms.Button
         Me.lblZKI1 = New System.Windows.Forms.Label
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblDesktopZKI = New System.Windows.Forms.Label
         Me.lblZKI2 = New System.Windows.Forms.Label
-        Me.Button1 = New System.Windows.Forms.Button
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.btnImport = New System.Windows.Forms.Button
+        Me.btnRemove = New System.Windows.Forms.Button
         Me.lblCertStatus = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
         Me.txtOIB = New System.Windows.Forms.TextBox
@@ -35,7 +35,7 @@ Partial Class frmZKItest
         Me.Label4 = New System.Windows.Forms.Label
         Me.txtZaporka = New System.Windows.Forms.TextBox
         Me.Label7 = New System.Windows.Forms.Label
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.btnCertifikati = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'btnZKI
@@ -53,12 +53,12 @@ Partial Class frmZKItest
         Me.lblZKI1.Size = New System.Drawing.Size(233, 20)
         Me.lblZKI1.Text = "Verzija dobivanja ZKI 1"
         '
-        'Label1
+        'lblDesktopZKI
         '
-        Me.Label1.Location = New System.Drawing.Point(3, 232)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(233, 57)
-        Me.Label1.Text = "Unesi ZKI broj koji je izračunat u desktop aplikaciji radi usporedbe sa istim par" & _
+        Me.lblDesktopZKI.Location = New System.Drawing.Point(3, 232)
+        Me.lblDesktopZKI.Name = "lblDesktopZKI"
+        Me.lblDesktopZKI.Size = New System.Drawing.Size(233, 57)
+        Me.lblDesktopZKI.Text = "Unesi ZKI broj koji je izračunat u desktop aplikaciji radi usporedbe sa istim par" & _
             "ametrima i certifikatom"
         '
         'lblZKI2
@@ -68,21 +68,21 @@ Partial Class frmZKItest
         Me.lblZKI2.Size = New System.Drawing.Size(233, 20)
         Me.lblZKI2.Text = "Verzija dobivanja ZKI 2"
         '
-        'Button1
+        'btnImport
         '
-        Me.Button1.Location = New System.Drawing.Point(4, 51)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(230, 20)
-        Me.Button1.TabIndex = 5
-        Me.Button1.Text = "Uvezi Certifikat u store  iz file-a"
+        Me.btnImport.Location = New System.Drawing.Point(4, 51)
+        Me.btnImport.Name = "btnImport"
+        Me.btnImport.Size = New System.Drawing.Size(230, 20)
+        Me.btnImport.TabIndex = 5
+        Me.btnImport.Text = "Uvezi Certifikat u store  iz file-a"
         '
-        'Button2
+        'btnRemove
         '
-        Me.Button2.Location = New System.Drawing.Point(4, 77)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(230, 20)
-        Me.Button2.TabIndex = 6
-        Me.Button2.Text = "Makni Certifikat iz store-a"
+        Me.btnRemove.Location = New System.Drawing.Point(4, 77)
+        Me.btnRemove.Name = "btnRemove"
+        Me.btnRemove.Size = New System.Drawing.Size(230, 20)
+        Me.btnRemove.TabIndex = 6
+        Me.btnRemove.Text = "Makni Certifikat iz store-a"
         '
         'lblCertStatus
         '
@@ -149,13 +149,13 @@ Partial Class frmZKItest
         Me.Label7.Size = New System.Drawing.Size(102, 10)
         Me.Label7.Text = "Zaporka"
         '
-        'Button3
+        'btnCertifikati
         '
-        Me.Button3.Location = New System.Drawing.Point(97, 274)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(143, 20)
-        Me.Button3.TabIndex = 34
-        Me.Button3.Text = "Instalirani Certifikati"
+        Me.btnCertifikati.Location = New System.Drawing.Point(97, 274)
+        Me.btnCertifikati.Name = "btnCertifikati"
+        Me.btnCertifikati.Size = New System.Drawing.Size(143, 20)
+        Me.btnCertifikati.TabIndex = 34
+        Me.btnCertifikati.Text = "Instalirani Certifikati"
         '
         'frmZKItest
         '
@@ -163,17 +163,17 @@ Partial Class frmZKItest
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(240, 294)
-        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.btnCertifikati)
         Me.Controls.Add(Me.txtZaporka)
         Me.Controls.Add(Me.Label7)
         Me.Controls.Add(Me.txtCertName)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.txtOIB)
         Me.Controls.Add(Me.lblCertStatus)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnRemove)
+        Me.Controls.Add(Me.btnImport)
         Me.Controls.Add(Me.lblZKI2)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblDesktopZKI)
         Me.Controls.Add(Me.lblZKI1)
         Me.Controls.Add(Me.btnZKI)
         Me.Controls.Add(Me.Label3)
@@ -186,10 +186,10 @@ Partial Class frmZKItest
     End Sub
     Friend WithEvents btnZKI As System.Windows.Forms.Button
     Friend WithEvents lblZKI1 As System.Windows.Forms.Label
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblDesktopZKI As System.Windows.Forms.Label
     Friend WithEvents lblZKI2 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnImport As System.Windows.Forms.Button
+    Friend WithEvents btnRemove As System.Windows.Forms.Button
     Friend WithEvents lblCertStatus As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents txtOIB As System.Windows.Forms.TextBox
@@ -198,6 +198,6 @@ Partial Class frmZKItest
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents txtZaporka As System.Windows.Forms.TextBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents btnCertifikati As System.Windows.Forms.Button
 
 End Class

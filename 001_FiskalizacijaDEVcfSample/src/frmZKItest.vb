@@ -8,7 +8,7 @@ Public Class frmZKItest
         Application.Run(My.Forms.frmZKItest)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub frmZKItest_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles MyBase.Load
         'provjera da li je certifikat već instaliran
         btnZKI.Enabled = PomocneFunkcije.CheckIfExistPFXCertificate(txtCertName.Text)
@@ -33,8 +33,8 @@ Public Class frmZKItest
             Dim sPodaci As String
 
             '1. funkcija
-            Label1.Text = "eb6a27359f1fa5d41d6adaad722c7da6"
-            Label1.Text = Label1.Text & "         OVO JE ZKI IZ IZRAČUNAN POMOĆU DESKTOP APLIKACIJE RADI PROVJERE"
+            lblDesktopZKI.Text = "eb6a27359f1fa5d41d6adaad722c7da6"
+            lblDesktopZKI.Text = lblDesktopZKI.Text & "         OVO JE ZKI IZ IZRAČUNAN POMOĆU DESKTOP APLIKACIJE RADI PROVJERE"
             lblZKI1.Text = PopratneFunkcije.Razno.ZastitniKodIzracun(txtCertName.Text, txtOIB.Text, "19.11.2012 20:46:10".Replace("T", " "), "1", "1", "1", "125.00")
 
             '2. funkcija
@@ -55,8 +55,8 @@ Public Class frmZKItest
     End Function
 
     'imporat certifikata u store
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-        Handles Button1.Click
+    Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles btnImport.Click
         'testni certifikat
         'prvo provjeriti da li je već importirano
 
@@ -87,7 +87,7 @@ Public Class frmZKItest
 
     End Sub
     'remove certifikata iz store-a
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
 
         If PomocneFunkcije.CheckIfExistPFXCertificate(txtCertName.Text) = True Then
             If PomocneFunkcije.RemovePFXCertificate(txtCertName.Text) = True Then
@@ -107,7 +107,7 @@ Public Class frmZKItest
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub btnCertifikati_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCertifikati.Click
 
         Dim frm As New frmCertifikati
 

@@ -124,14 +124,14 @@ Public Class ZkiTests
         Try
             Dim f = Shown()
             Ctl(Of TextBox)(f, "txtZaporka").Text = "kriva"
-            Assert.Empty(Click(f, "Button1"))
+            Assert.Empty(Click(f, "btnImport"))
             Assert.Equal("Certifikat nije učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
             Assert.Equal(Drawing.Color.Red, Ctl(Of Label)(f, "lblCertStatus").BackColor)
             Ctl(Of TextBox)(f, "txtZaporka").Text = "lozinka"
-            Assert.Empty(Click(f, "Button1"))
+            Assert.Empty(Click(f, "btnImport"))
             Assert.Equal("Certifikat učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
             Assert.True(Ctl(Of Button)(f, "btnZKI").Enabled)
-            Assert.Empty(Click(f, "Button1"))
+            Assert.Empty(Click(f, "btnImport"))
             Assert.Equal("Certifikat već učitan u store", Ctl(Of Label)(f, "lblCertStatus").Text)
         Finally
             File.Delete(beside)
@@ -142,7 +142,7 @@ Public Class ZkiTests
     Public Sub Z2_MissingFileNamesItsPath()
         Dim f = Shown()
         Ctl(Of TextBox)(f, "txtCertName").Text = "NEMA"
-        Dim seen = Click(f, "Button1")
+        Dim seen = Click(f, "btnImport")
         Assert.Equal({"CERT FILE NE POSTOJI|" & Prog & "\NEMA.pfx|"}, seen)
     End Sub
 
@@ -150,7 +150,7 @@ Public Class ZkiTests
     Public Sub Z3_RemoveTakesCertificateOut()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         Dim f = Shown()
-        Assert.Empty(Click(f, "Button2"))
+        Assert.Empty(Click(f, "btnRemove"))
         Assert.Equal("Certifikat maknut u store-a", Ctl(Of Label)(f, "lblCertStatus").Text)
         Assert.False(Ctl(Of Button)(f, "btnZKI").Enabled)
         Assert.Equal(0, Potpisivanje.ListaCertifikataUstoru().Count)
@@ -179,7 +179,7 @@ Public Class ZkiTests
         ' An organisation without the HR prefix leaves out neither that certificate nor the rest.
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 3"), "lozinka")
         Dim expiry = Function(cn As String) New X509Certificate2(Path.Combine(Tmp, cn & ".pem")).NotAfter.ToShortDateString()
-        Dim seen = Click(Shown(), "Button3")
+        Dim seen = Click(Shown(), "btnCertifikati")
         Assert.Single(seen)
         Assert.Equal({"FISKAL 1 " & expiry("FISKAL 1"), "FISKAL 2 " & expiry("FISKAL 2"), "FISKAL 3 " & expiry("FISKAL 3")}, seen(0).Split("|"c)(2).Split(";"c).OrderBy(Function(s) s))
     End Sub
