@@ -27,17 +27,15 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.AppSys.Classes
 
                 if (Certifikat != null)
                 {
-                    System.Security.Cryptography.X509Certificates.X500DistinguishedName x500DistinguishedName = new System.Security.Cryptography.X509Certificates.X500DistinguishedName(Certifikat.SubjectName);
-
                     // One entry a line and no quotes, so a value that holds a comma stays whole.
-                    string[] x500Distingvishanami = x500DistinguishedName.Decode(X500DistinguishedNameFlags.UseNewLines | X500DistinguishedNameFlags.DoNotUseQuotes).Split('\r', '\n');
-                    foreach (string x500DistingvishanItem in x500Distingvishanami)
+                    string[] nameEntries = Certifikat.SubjectName.Decode(X500DistinguishedNameFlags.UseNewLines | X500DistinguishedNameFlags.DoNotUseQuotes).Split('\r', '\n');
+                    foreach (string nameEntry in nameEntries)
                     {
-                        if (x500DistingvishanItem.Trim().StartsWith("O="))
+                        if (nameEntry.Trim().StartsWith("O="))
                         {
                             // Takes the last 11 characters of the O= entry as the number; if
                             // several O= entries exist, the last one wins.
-                            Oib = x500DistingvishanItem.Substring(x500DistingvishanItem.Length - 11);
+                            Oib = nameEntry.Substring(nameEntry.Length - 11);
                         }
                     }
                 }
