@@ -38,9 +38,9 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
 
                 // Must run before any Load method, because GetType reads reader.Name at the
                 // current position and the Load methods move the reader forward.
-                XMLType a = GetType(input, reader);
+                XMLType xmlType = GetType(input, reader);
 
-                switch (a) {
+                switch (xmlType) {
                     case XMLType.PoslovniProstorOdgovor:
                         return LoadPoslovniProstorOdgovor(reader);
                     case XMLType.PoslovniProstorZahtjev:
@@ -325,7 +325,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
         /// </summary>
         private static RacunOdgovor LoadRacunOdgovor(XmlReader reader) {
 
-            var zahtjev = new RacunOdgovor();
+            var odgovor = new RacunOdgovor();
 
             while (reader.Read()) {
                 // Only detect start elements.
@@ -334,50 +334,50 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
                     switch (reader.Name.ToLower()) {
                         case "tns:idporuke":
                             if (reader.Read()) {
-                                zahtjev.IdPoruke = reader.Value;
+                                odgovor.IdPoruke = reader.Value;
                             }
                             break;
                         case "tns:datumvrijeme":
                             if (reader.Read()) {
-                                zahtjev.DatumVrijeme = reader.Value;
+                                odgovor.DatumVrijeme = reader.Value;
                             }
                             break;
                         // Jir is the only body field read from an invoice response.
                         case "tns:jir":
                             if (reader.Read()) {
-                                zahtjev.Jir = reader.Value;
+                                odgovor.Jir = reader.Value;
                             }
                             break;
                         case "digestvalue":
                             if (reader.Read()) {
-                                zahtjev.DigestValue = reader.Value;
+                                odgovor.DigestValue = reader.Value;
                             }
                             break;
                         case "signaturevalue":
                             if (reader.Read()) {
-                                zahtjev.SignatureValue = reader.Value;
+                                odgovor.SignatureValue = reader.Value;
                             }
                             break;
                         case "x509issuername":
                             if (reader.Read()) {
-                                zahtjev.X509IssuerName = reader.Value;
+                                odgovor.X509IssuerName = reader.Value;
                             }
                             break;
                         case "x509serialnumber":
                             if (reader.Read()) {
-                                zahtjev.X509SerialNumber = reader.Value;
+                                odgovor.X509SerialNumber = reader.Value;
                             }
                             break;
                         case "x509certificate":
                             if (reader.Read()) {
-                                zahtjev.X509Certificate = reader.Value;
+                                odgovor.X509Certificate = reader.Value;
                             }
                             break;
                         case "reference":
-                            zahtjev.URI = reader["URI"];
+                            odgovor.URI = reader["URI"];
                             break;
                         case "tns:racunodgovor":
-                            zahtjev.Id = reader["Id"];
+                            odgovor.Id = reader["Id"];
                             break;
                         case "object":
                             break;
@@ -386,7 +386,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
                     }
                 }
             }
-            return zahtjev;
+            return odgovor;
         }
 
         /// <summary>
@@ -590,7 +590,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
         /// </summary>
         private static PoslovniProstorOdgovor LoadPoslovniProstorOdgovor(XmlReader reader) {
 
-            var zahtjev = new PoslovniProstorOdgovor();
+            var odgovor = new PoslovniProstorOdgovor();
 
             while (reader.Read()) {
                 // Only detect start elements.
@@ -599,44 +599,44 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
                     switch (reader.Name.ToLower()) {
                         case "tns:idporuke":
                             if (reader.Read()) {
-                                zahtjev.IdPoruke = reader.Value;
+                                odgovor.IdPoruke = reader.Value;
                             }
                             break;
                         case "tns:datumvrijeme":
                             if (reader.Read()) {
-                                zahtjev.DatumVrijeme = reader.Value;
+                                odgovor.DatumVrijeme = reader.Value;
                             }
                             break;
                         case "digestvalue":
                             if (reader.Read()) {
-                                zahtjev.DigestValue = reader.Value;
+                                odgovor.DigestValue = reader.Value;
                             }
                             break;
                         case "signaturevalue":
                             if (reader.Read()) {
-                                zahtjev.SignatureValue = reader.Value;
+                                odgovor.SignatureValue = reader.Value;
                             }
                             break;
                         case "x509issuername":
                             if (reader.Read()) {
-                                zahtjev.X509IssuerName = reader.Value;
+                                odgovor.X509IssuerName = reader.Value;
                             }
                             break;
                         case "x509serialnumber":
                             if (reader.Read()) {
-                                zahtjev.X509SerialNumber = reader.Value;
+                                odgovor.X509SerialNumber = reader.Value;
                             }
                             break;
                         case "x509certificate":
                             if (reader.Read()) {
-                                zahtjev.X509Certificate = reader.Value;
+                                odgovor.X509Certificate = reader.Value;
                             }
                             break;
                         case "reference":
-                            zahtjev.URI = reader["URI"];
+                            odgovor.URI = reader["URI"];
                             break;
                         case "tns:poslovniprostorodgovor":
-                            zahtjev.Id = reader["Id"];
+                            odgovor.Id = reader["Id"];
                             break;
                         case "object":
                             break;
@@ -645,7 +645,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer.Classes {
                     }
                 }
             }
-            return zahtjev;
+            return odgovor;
         }
 
         /// <summary>
