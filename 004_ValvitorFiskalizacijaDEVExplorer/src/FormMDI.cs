@@ -28,7 +28,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// <summary>
         /// The object of the focused row, or null when there is none.
         /// </summary>
-        public object GetCurrectSelectdObject()
+        public object GetCurrentSelectedObject()
         {
             return gridData.GetFocusedRow();
         }
@@ -40,7 +40,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
 
         private void gridData_RowDoubleClick(object sender, EventArgs e)
         {
-            object obj = GetCurrectSelectdObject();
+            object obj = GetCurrentSelectedObject();
             Form frm = null;
 
             // A premises response has no view dialog, so its rows open nothing.

@@ -22,7 +22,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// <summary>
         /// Matches CreateMDIGridForm so that the worker can pass it to Invoke.
         /// </summary>
-        public delegate void CallBack(System.Collections.IList lstRacunZahtjev, string name);
+        public delegate void CallBack(System.Collections.IList dataSource, string name);
 
         private BackgroundWorker _worker = new BackgroundWorker();
 
@@ -88,34 +88,34 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
 
             for (int i = 0; i < files.Length; i++)
             {
-                string fileName = files.GetValue(i).ToString();
+                string fileName = files[i];
                 // A null result or a type not named in the switch leaves the file out of every
                 // grid, but it still counts toward progress.
-                var type = Classes.BusinessClass.Process(fileName);
+                var message = Classes.BusinessClass.Process(fileName);
 
-                if (type != null)
+                if (message != null)
                 {
                     // The switch matches the exact runtime type name, so a subclass of any of
                     // these types is dropped, and a renamed class must be renamed here too.
-                    switch (type.GetType().Name)
+                    switch (message.GetType().Name)
                     {
                         case "RacunZahtjev":
-                            lstRacunZahtjev.Add((RacunZahtjev)type);
+                            lstRacunZahtjev.Add((RacunZahtjev)message);
                             break;
                         case "RacunZahtjevWithSignature":
-                            lstRacunZahtjevWithSignature.Add((RacunZahtjevWithSignature)type);
+                            lstRacunZahtjevWithSignature.Add((RacunZahtjevWithSignature)message);
                             break;
                         case "RacunOdgovor":
-                            lstRacunOdgovor.Add((RacunOdgovor)type);
+                            lstRacunOdgovor.Add((RacunOdgovor)message);
                             break;
                         case "PoslovniProstorZahtjev":
-                            lstPoslovniProstorZahtjev.Add((PoslovniProstorZahtjev)type);
+                            lstPoslovniProstorZahtjev.Add((PoslovniProstorZahtjev)message);
                             break;
                         case "PoslovniProstorZahtjevWithSignature":
-                            lstPoslovniProstorZahtjevWithSignature.Add((PoslovniProstorZahtjevWithSignature)type);
+                            lstPoslovniProstorZahtjevWithSignature.Add((PoslovniProstorZahtjevWithSignature)message);
                             break;
                         case "PoslovniProstorOdgovor":
-                            lstPoslovniProstorOdgovor.Add((PoslovniProstorOdgovor)type);
+                            lstPoslovniProstorOdgovor.Add((PoslovniProstorOdgovor)message);
                             break;
                     }
 
@@ -130,29 +130,17 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             // Grid forms must be created on the UI thread. Invoke blocks until each one is built.
             // All six kinds are sent even when empty, so a tab from an earlier load is closed once
             // its kind no longer appears.
-            var c = new CallBack(CreateMDIGridForm);
-            this.Invoke(c, new object[] { lstRacunZahtjev, Resources.RacunZahtjev });
-            c = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstRacunZahtjev, Resources.RacunZahtjev });
 
-            var d = new CallBack(CreateMDIGridForm);
-            this.Invoke(d, new object[] { lstRacunZahtjevWithSignature, Resources.RacunZahtjevWithSignature });
-            d = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstRacunZahtjevWithSignature, Resources.RacunZahtjevWithSignature });
 
-            var f = new CallBack(CreateMDIGridForm);
-            this.Invoke(f, new object[] { lstRacunOdgovor, Resources.RacunOdgovor });
-            f = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstRacunOdgovor, Resources.RacunOdgovor });
 
-            var g = new CallBack(CreateMDIGridForm);
-            this.Invoke(g, new object[] { lstPoslovniProstorZahtjev, Resources.PoslovniProstorZahtjev });
-            g = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstPoslovniProstorZahtjev, Resources.PoslovniProstorZahtjev });
 
-            var h = new CallBack(CreateMDIGridForm);
-            this.Invoke(h, new object[] { lstPoslovniProstorZahtjevWithSignature, Resources.PoslovniProstorZahtjevWithSignature });
-            h = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstPoslovniProstorZahtjevWithSignature, Resources.PoslovniProstorZahtjevWithSignature });
 
-            var j = new CallBack(CreateMDIGridForm);
-            this.Invoke(j, new object[] { lstPoslovniProstorOdgovor, Resources.PoslovniProstorOdgovor });
-            j = null;
+            this.Invoke(new CallBack(CreateMDIGridForm), new object[] { lstPoslovniProstorOdgovor, Resources.PoslovniProstorOdgovor });
 
         }
 
@@ -276,21 +264,21 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             _worker.RunWorkerAsync(fileArray);
         }
 
-        private void CreateMDIGridForm(System.Collections.IList lstRacunZahtjev, string name)
+        private void CreateMDIGridForm(System.Collections.IList dataSource, string name)
         {
             // A tab is found again by its Name, which is the resource string for its kind, so each
             // kind must have a distinct string.
             var iFormMDI = IsExistMDI(name);
 
             // An empty list never opens a tab. It only disposes one that already exists.
-            if (lstRacunZahtjev.Count > 0)
+            if (dataSource.Count > 0)
             {
                 if (iFormMDI == null)
                     iFormMDI = new FormMDI();
 
                 iFormMDI.Name = name;
                 iFormMDI.Text = name;
-                iFormMDI.LoadDataSource(lstRacunZahtjev);
+                iFormMDI.LoadDataSource(dataSource);
                 iFormMDI.MdiParent = this;
                 iFormMDI.Show();
             }
@@ -304,14 +292,11 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// </summary>
         private FormMDI IsExistMDI(string formName)
         {
-            FormMDI formMDI;
-
             foreach (Form frm in MdiChildren)
             {
                 if (frm.Name == formName)
                 {
-                    formMDI = (FormMDI)frm;
-                    return formMDI;
+                    return (FormMDI)frm;
                 }
             }
 
@@ -400,7 +385,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             // With no tab open, or no row selected, the calculator gets whatever this leaves in
             // obj, possibly null.
             if (mdi != null)
-                obj = mdi.GetCurrectSelectdObject();
+                obj = mdi.GetCurrentSelectedObject();
 
             using (var frmCalculator = new frmCalculateZki(obj))
             {

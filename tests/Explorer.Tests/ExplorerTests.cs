@@ -331,7 +331,7 @@ namespace Explorer.Tests
                 foreach (FormMDI mdi in main.MdiChildren)
                 {
                     mdi.gridData.FocusRow(0);
-                    object row = mdi.GetCurrectSelectdObject();
+                    object row = mdi.GetCurrentSelectedObject();
                     List<string> seen = Dialogs(() => Call(mdi, "gridData_RowDoubleClick", mdi.gridData, EventArgs.Empty), f =>
                     {
                         Assert.Equal("frmView" + row.GetType().Name, f.GetType().Name);
@@ -579,8 +579,8 @@ namespace Explorer.Tests
             {
                 FormMDI mdi = new FormMDI();
                 mdi.LoadDataSource(new List<RacunZahtjev>());
-                Assert.Null(mdi.GetCurrectSelectdObject());
-                using (frmCalculateZki calculator = new frmCalculateZki(mdi.GetCurrectSelectdObject()))
+                Assert.Null(mdi.GetCurrentSelectedObject());
+                using (frmCalculateZki calculator = new frmCalculateZki(mdi.GetCurrentSelectedObject()))
                     Assert.Equal("", Field<TextEdit>(calculator, "txtOib").Text);
             });
         }
