@@ -239,8 +239,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             this.KeyPreview = true;
             this.MaximizeBox = false;
             this.Name = "frmViewPoslovniProstorZahtjev";
-            this.Load += new System.EventHandler(this.frmViewPoslovniProstorOdgovor_Load);
-            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorOdgovor_KeyDown);
+            this.Load += new System.EventHandler(this.frmViewPoslovniProstorZahtjev_Load);
+            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorZahtjev_KeyDown);
             ((System.ComponentModel.ISupportInitialize)(this.txtIdPoruke.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.txtDatumVrijeme.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.txtOib.Properties)).EndInit();

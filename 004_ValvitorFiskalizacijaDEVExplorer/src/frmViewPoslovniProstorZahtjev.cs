@@ -12,17 +12,17 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// The boxes are filled on Load, not here, so changes made to the object after loading are
         /// not shown.
         /// </summary>
-        public frmViewPoslovniProstorZahtjev(PoslovniProstorZahtjev objPoslovniProstorOdgovor)
+        public frmViewPoslovniProstorZahtjev(PoslovniProstorZahtjev objPoslovniProstorZahtjev)
         {
             InitializeComponent();
-            _objPoslovniProstorZahtjev = objPoslovniProstorOdgovor;
+            _objPoslovniProstorZahtjev = objPoslovniProstorZahtjev;
         }
 
         /// <summary>
         /// The designer file wires this handler to Load by this exact name, so a rename must be
         /// matched there.
         /// </summary>
-        private void frmViewPoslovniProstorOdgovor_Load(object sender, EventArgs e)
+        private void frmViewPoslovniProstorZahtjev_Load(object sender, EventArgs e)
         {
             // With null, every box keeps its designer value.
             if (_objPoslovniProstorZahtjev != null)
@@ -47,7 +47,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             this.Close();
         }
 
-        private void  frmViewPoslovniProstorOdgovor_KeyDown(object sender, KeyEventArgs e)
+        private void  frmViewPoslovniProstorZahtjev_KeyDown(object sender, KeyEventArgs e)
         {
             // This reaches the form over a focused box only because the designer sets KeyPreview
             // to true.

@@ -57,13 +57,13 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
           #endregion
 
           #region "CONSTRUCTOR"
-            public frmViewPoslovniProstorZahtjevWithSignature(PoslovniProstorZahtjevWithSignature objPoslovniProstorOdgovor)
+            public frmViewPoslovniProstorZahtjevWithSignature(PoslovniProstorZahtjevWithSignature objPoslovniProstorZahtjevWithSignature)
             {
                 // Builds the controls first. The request is only stored here and is read later, in
                 // Load.
                 InitializeComponent();
 
-                _objPoslovniProstorZahtjevWithSignature = objPoslovniProstorOdgovor;
+                _objPoslovniProstorZahtjevWithSignature = objPoslovniProstorZahtjevWithSignature;
             }
           #endregion
 
@@ -74,7 +74,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
                     /// Wired to Load in InitializeComponent. It runs when the form is shown, after
                     /// the constructor has stored the request.
                     /// </summary>
-                    private void frmViewPoslovniProstorOdgovor_Load(object sender, EventArgs e)
+                    private void frmViewPoslovniProstorZahtjevWithSignature_Load(object sender, EventArgs e)
                     {
                          // A null request is allowed. The dialog still opens, and every box keeps
                          // the text it got from the resources.
@@ -112,7 +112,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
                     /// InitializeComponent sets KeyPreview to true. Without that, Escape would go
                     /// only to the focused editor and the dialog would stay open.
                     /// </summary>
-                    private void frmViewPoslovniProstorOdgovor_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e)
+                    private void frmViewPoslovniProstorZahtjevWithSignature_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e)
                     {
                         if (e.KeyCode == System.Windows.Forms.Keys.Escape)
                         {
@@ -304,8 +304,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
                 this.KeyPreview = true;
                 this.MaximizeBox = false;
                 this.Name = "frmViewPoslovniProstorZahtjevWithSignature";
-                this.Load += new EventHandler(this.frmViewPoslovniProstorOdgovor_Load);
-                this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorOdgovor_KeyDown);
+                this.Load += new EventHandler(this.frmViewPoslovniProstorZahtjevWithSignature_Load);
+                this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorZahtjevWithSignature_KeyDown);
 
                 foreach (TextEdit edit in edits)
                 {

@@ -50,10 +50,10 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// The request may be null. It is only read in the Load handler, so it is stored after
         /// InitializeComponent and before the form is shown.
         /// </summary>
-        public frmViewRacunZahtjev(RacunZahtjev objPoslovniProstorOdgovor)
+        public frmViewRacunZahtjev(RacunZahtjev objRacunZahtjev)
         {
             this.InitializeComponent();
-            this._objRacunZahtjev = objPoslovniProstorOdgovor;
+            this._objRacunZahtjev = objRacunZahtjev;
         }
 
         private void btnClose_Click(object sender, EventArgs e)
@@ -66,7 +66,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// KeyPreview to true; without it, Escape would reach the focused editor and the form would
         /// stay open.
         /// </summary>
-        private void frmViewPoslovniProstorOdgovor_KeyDown(object sender, KeyEventArgs e)
+        private void frmViewRacunZahtjev_KeyDown(object sender, KeyEventArgs e)
         {
             if (e.KeyCode == Keys.Escape)
             {
@@ -78,7 +78,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
         /// Wired to Load in InitializeComponent, so renaming this handler or the KeyDown one means
         /// updating those += lines too.
         /// </summary>
-        private void frmViewPoslovniProstorOdgovor_Load(object sender, EventArgs e)
+        private void frmViewRacunZahtjev_Load(object sender, EventArgs e)
         {
             // A null request leaves every box empty instead of throwing.
             if (this._objRacunZahtjev != null)
@@ -300,8 +300,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer
             base.KeyPreview = true;
             base.MaximizeBox = false;
             base.Name = "frmViewRacunZahtjev";
-            this.Load += new System.EventHandler(this.frmViewPoslovniProstorOdgovor_Load);
-            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorOdgovor_KeyDown);
+            this.Load += new System.EventHandler(this.frmViewRacunZahtjev_Load);
+            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewRacunZahtjev_KeyDown);
             this.txtIdPoruke.Properties.EndInit();
             this.txtDatumVrijeme.Properties.EndInit();
             this.txtOib.Properties.EndInit();

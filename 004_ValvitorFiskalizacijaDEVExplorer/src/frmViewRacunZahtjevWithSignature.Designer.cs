@@ -413,8 +413,8 @@ namespace Valvitor.FiskalizacijaDEV.Explorer {
             this.KeyPreview = true;
             this.MaximizeBox = false;
             this.Name = "frmViewRacunZahtjevWithSignature";
-            this.Load += new System.EventHandler(this.frmViewPoslovniProstorOdgovor_Load);
-            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewPoslovniProstorOdgovor_KeyDown);
+            this.Load += new System.EventHandler(this.frmViewRacunZahtjevWithSignature_Load);
+            this.KeyDown += new System.Windows.Forms.KeyEventHandler(this.frmViewRacunZahtjevWithSignature_KeyDown);
             ((System.ComponentModel.ISupportInitialize)(this.txtIdPoruke.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.txtDatumVrijeme.Properties)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.txtId.Properties)).EndInit();

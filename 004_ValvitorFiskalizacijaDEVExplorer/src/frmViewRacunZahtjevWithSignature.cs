@@ -11,12 +11,12 @@ namespace Valvitor.FiskalizacijaDEV.Explorer {
         /// The request is only stored here and read at Load, so changes made before the form shows
         /// will appear.
         /// </summary>
-        public frmViewRacunZahtjevWithSignature(RacunZahtjevWithSignature objPoslovniProstorOdgovor) {
+        public frmViewRacunZahtjevWithSignature(RacunZahtjevWithSignature objRacunZahtjevWithSignature) {
             InitializeComponent();
-            _objRacunZahtjevWithSignature = objPoslovniProstorOdgovor;
+            _objRacunZahtjevWithSignature = objRacunZahtjevWithSignature;
         }
 
-        private void frmViewPoslovniProstorOdgovor_Load(object sender, EventArgs e) {
+        private void frmViewRacunZahtjevWithSignature_Load(object sender, EventArgs e) {
             // A null request still opens the dialog, with every field left blank.
             if (_objRacunZahtjevWithSignature != null) {
 
@@ -54,7 +54,7 @@ namespace Valvitor.FiskalizacijaDEV.Explorer {
             Close();
         }
 
-        private void frmViewPoslovniProstorOdgovor_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e) {
+        private void frmViewRacunZahtjevWithSignature_KeyDown(object sender, System.Windows.Forms.KeyEventArgs e) {
 
             // This reaches the form only because the designer sets KeyPreview. Without it, the
             // focused read-only editor would take Escape and the dialog would stay open.
