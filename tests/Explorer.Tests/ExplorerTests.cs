@@ -249,7 +249,7 @@ namespace Explorer.Tests
         private static void AssertAllKinds(frmMain main) { Assert.Equal(Files.Kinds.Where(k => k[1] != null).ToDictionary(k => k[1], k => k[2]), Tabs(main)); }
 
         [Fact]
-        public void E1_ClosingSavesPlaceSizeAndFolderForTheNextStart()
+        public void ClosingSavesPlaceSizeAndFolderForTheNextStart()
         {
             Ui(() =>
             {
@@ -268,7 +268,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E2_OpenFilesGivesATabPerKindWithoutTheUnknownFile()
+        public void OpenFilesGivesATabPerKindWithoutTheUnknownFile()
         {
             Ui(() =>
             {
@@ -282,7 +282,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E3_OpenFolderReadsEveryXmlOfTheFolder()
+        public void OpenFolderReadsEveryXmlOfTheFolder()
         {
             Ui(() =>
             {
@@ -294,7 +294,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E4_RefreshReadsTheFolderAgainOrTheSameFiles()
+        public void RefreshReadsTheFolderAgainOrTheSameFiles()
         {
             Ui(() =>
             {
@@ -322,7 +322,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E5_ARowOpensTheDialogOfItsKindThatEscapeCloses()
+        public void ARowOpensTheDialogOfItsKindThatEscapeCloses()
         {
             Ui(() =>
             {
@@ -344,7 +344,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E6_ExportsWriteTheActiveGridsRows()
+        public void ExportsWriteTheActiveGridsRows()
         {
             Ui(() =>
             {
@@ -364,7 +364,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E7_PrintPreviewShowsTheActiveGrid()
+        public void PrintPreviewShowsTheActiveGrid()
         {
             Ui(() =>
             {
@@ -381,7 +381,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E8_ZkiIsOpensslsForTheCertificatesOibAndAnotherOibGetsAMessage()
+        public void ZkiIsOpensslsForTheCertificatesOibAndAnotherOibGetsAMessage()
         {
             File.WriteAllText(Path.Combine(files.Dir, "zki.txt"), Files.Oib + "19.11.2012 20:46:10" + "111125.00");
             files.Openssl("dgst -sha1 -sign key.pem -out zki.sig zki.txt");
@@ -408,7 +408,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E9_EchoComesBackFromTheCis()
+        public void EchoComesBackFromTheCis()
         {
             TcpListener tcp = new TcpListener(IPAddress.Loopback, 0);
             tcp.Start();
@@ -432,7 +432,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E10_SettingsOkSavesAndRefreshesEveryGridAndCancelKeepsThem()
+        public void SettingsOkSavesAndRefreshesEveryGridAndCancelKeepsThem()
         {
             Ui(() =>
             {
@@ -459,7 +459,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E11_AboutShowsTheProgramsNameAndVersion()
+        public void AboutShowsTheProgramsNameAndVersion()
         {
             Ui(() =>
             {
@@ -471,7 +471,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E12_LinksHandTheirAddressesToTheBrowser()
+        public void LinksHandTheirAddressesToTheBrowser()
         {
             string dir = Files.Temp(), log = Path.Combine(dir, "log");
             File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh\necho \"$1\" >> " + log + "\n");
@@ -494,7 +494,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E13_AFoundUpdateDisablesTheRibbonAndItsStartDetachesTheMdiManager()
+        public void AFoundUpdateDisablesTheRibbonAndItsStartDetachesTheMdiManager()
         {
             string dir = Files.Temp();
             File.WriteAllText(Path.Combine(dir, "version.txt"), "99.0.0.0\n");
@@ -520,7 +520,7 @@ namespace Explorer.Tests
         }
 
         [Fact]
-        public void E14_ProgramStartsTheWindowThatExitEnds()
+        public void ProgramStartsTheWindowThatExitEnds()
         {
             Ui(() =>
             {

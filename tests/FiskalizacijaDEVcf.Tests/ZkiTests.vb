@@ -107,7 +107,7 @@ Public Class ZkiTests
     End Function
 
     <Fact>
-    Public Sub Z1_StartShowsWhetherCertificateIsInStore()
+    Public Sub StartShowsWhetherCertificateIsInStore()
         Dim f = Shown()
         Assert.Equal("Certifikat ne postoji u store-u", Ctl(Of Label)(f, "lblCertStatus").Text)
         Assert.False(Ctl(Of Button)(f, "btnZKI").Enabled)
@@ -118,7 +118,7 @@ Public Class ZkiTests
     End Sub
 
     <Fact>
-    Public Sub Z2_ImportFromProgramFolder()
+    Public Sub ImportFromProgramFolder()
         Dim beside = Path.Combine(Prog, "FISKAL 1.pfx")
         File.Copy(Pfx("FISKAL 1"), beside, True)
         Try
@@ -139,7 +139,7 @@ Public Class ZkiTests
     End Sub
 
     <Fact>
-    Public Sub Z2_MissingFileNamesItsPath()
+    Public Sub MissingFileNamesItsPath()
         Dim f = Shown()
         Ctl(Of TextBox)(f, "txtCertName").Text = "NEMA"
         Dim seen = Click(f, "btnImport")
@@ -147,7 +147,7 @@ Public Class ZkiTests
     End Sub
 
     <Fact>
-    Public Sub Z3_RemoveTakesCertificateOut()
+    Public Sub RemoveTakesCertificateOut()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         Dim f = Shown()
         Assert.Empty(Click(f, "btnRemove"))
@@ -158,7 +158,7 @@ Public Class ZkiTests
     End Sub
 
     <Fact>
-    Public Sub Z4_ZkiBothWaysEqualsOpenssl()
+    Public Sub ZkiBothWaysEqualsOpenssl()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         Dim f = Shown()
         Ctl(Of TextBox)(f, "txtOIB").Text = "11111111111"
@@ -173,7 +173,7 @@ Public Class ZkiTests
     End Sub
 
     <Fact>
-    Public Sub Z5_ListShowsNameAndExpiryOfEach()
+    Public Sub ListShowsNameAndExpiryOfEach()
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 1"), "lozinka")
         PomocneFunkcije.ImportPFXCertificate(Pfx("FISKAL 2"), "lozinka")
         ' An organisation without the HR prefix leaves out neither that certificate nor the rest.

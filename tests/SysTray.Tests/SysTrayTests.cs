@@ -134,7 +134,7 @@ namespace SysTray.Tests
         }
 
         [Fact]
-        public void T1_TrayIconMenuOpensSettingsAndExits()
+        public void TrayIconMenuOpensSettingsAndExits()
         {
             List<string> menu = null;
             bool visible = false;
@@ -163,7 +163,7 @@ namespace SysTray.Tests
         }
 
         [Fact]
-        public void T2_SnimiSavesAndOdustaniDoesNot()
+        public void SnimiSavesAndOdustaniDoesNot()
         {
             string dir = Path.Combine(cis.Dir, "t2");
             Directory.CreateDirectory(dir);
@@ -201,7 +201,7 @@ namespace SysTray.Tests
         }
 
         [Fact]
-        public void T3_PosaljiReportsAnswerErrorsAndTransportFailure()
+        public void PosaljiReportsAnswerErrorsAndTransportFailure()
         {
             ConfigurationForm form = Filled(Show(new Configuration(), cis.Dir), Cis.Oib, cis.Url);
             Button posalji = Field<Button>(form, "btnPosalji");
@@ -229,7 +229,7 @@ namespace SysTray.Tests
         }
 
         [Fact]
-        public void T4_FileButtonsSetChosenPaths()
+        public void FileButtonsSetChosenPaths()
         {
             ConfigurationForm form = Show(new Configuration(), cis.Dir);
             Field<TabControl>(form, "tabControl1").SelectedIndex = 1;
