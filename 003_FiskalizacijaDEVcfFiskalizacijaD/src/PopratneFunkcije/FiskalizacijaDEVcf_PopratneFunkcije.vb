@@ -67,52 +67,52 @@ Namespace PopratneFunkcije
                 Dim certifikatEnumerator As DigitalniCert.X509Certificate2Enumerator = store.Certificates.GetEnumerator()
                 Dim cert As DigitalniCert.X509Certificate2
 
-                Dim temp() As String
-                Dim data As String
+                Dim nameParts() As String
+                Dim prefix As String
 
                 While certifikatEnumerator.MoveNext()
                     cert = certifikatEnumerator.Current
                     Dim podaci As New CertPodaci.CertPodaci
                     ' parsiranje cert.Subject, in the order of GetName with "; " between entries and no
                     ' quotes, so a value that holds a comma stays whole.
-                    temp = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
-                    For Each istemp As String In temp
+                    nameParts = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
+                    For Each namePart As String In nameParts
                         ' A component shorter than two characters after trimming matches no case.
-                        data = Left(istemp.TrimStart(), 2)
+                        prefix = Left(namePart.TrimStart(), 2)
 
-                        Select Case data
+                        Select Case prefix
                             Case "C="
                                 ' The country is expected first in the name with no leading space,
                                 ' so only "C=" is skipped. The other offsets of 3 and 4 assume the
                                 ' "; " separator left a leading space.
-                                podaci.Drzava = istemp.Substring(2)
+                                podaci.Drzava = namePart.Substring(2)
                             Case "O="
                                 ' Takes the text between " O=" and the last "HR" as the company
                                 ' and everything after that "HR" as the OIB. For example, "
                                 ' O=FIRMA D.O.O. HR12345678901" gives Firma "FIRMA D.O.O. "
                                 ' (trailing space kept) and OIB "12345678901". With no "HR" the
                                 ' whole value is the company and the OIB stays empty.
-                                podaci.Firma = istemp.Substring(3, If(istemp.LastIndexOf("HR") < 0, istemp.Length, istemp.LastIndexOf("HR")) - 3)
-                                If istemp.LastIndexOf("HR") >= 0 Then podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
+                                podaci.Firma = namePart.Substring(3, If(namePart.LastIndexOf("HR") < 0, namePart.Length, namePart.LastIndexOf("HR")) - 3)
+                                If namePart.LastIndexOf("HR") >= 0 Then podaci.OIB = namePart.Substring(namePart.LastIndexOf("HR") + 2)
                             Case "L="
-                                podaci.Grad = istemp.Substring(3)
+                                podaci.Grad = namePart.Substring(3)
                             Case "CN"
-                                podaci.CertName = istemp.Substring(4)
+                                podaci.CertName = namePart.Substring(4)
                         End Select
                     Next
 
                     ' parsiranje cert.Issuer
-                    temp = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
-                    For Each istemp As String In temp
-                        data = Left(istemp.TrimStart(), 2)
+                    nameParts = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
+                    For Each namePart As String In nameParts
+                        prefix = Left(namePart.TrimStart(), 2)
 
-                        Select Case data
+                        Select Case prefix
                             Case "C="
-                                podaci.IssuerDrzava = istemp.Substring(2)
+                                podaci.IssuerDrzava = namePart.Substring(2)
                             Case "O="
-                                podaci.IssuerFirma = istemp.Substring(3)
+                                podaci.IssuerFirma = namePart.Substring(3)
                             Case "OU"
-                                podaci.IssuerCertName = istemp.Substring(4)
+                                podaci.IssuerCertName = namePart.Substring(4)
                         End Select
                     Next
 
@@ -146,43 +146,43 @@ Namespace PopratneFunkcije
                 Dim certifikatEnumerator As DigitalniCert.X509Certificate2Enumerator = store.Certificates.GetEnumerator()
                 Dim cert As DigitalniCert.X509Certificate2
 
-                Dim temp() As String
-                Dim data As String
+                Dim nameParts() As String
+                Dim prefix As String
 
                 While certifikatEnumerator.MoveNext()
                     cert = certifikatEnumerator.Current
                     If cert.GetName().Contains(String.Format("CN={0}", certificateSubject.ToUpper())) Then
 
                         ' parsiranje cert.Subject
-                        temp = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
-                        For Each istemp As String In temp
-                            data = Left(istemp.TrimStart(), 2)
+                        nameParts = cert.SubjectName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
+                        For Each namePart As String In nameParts
+                            prefix = Left(namePart.TrimStart(), 2)
 
-                            Select Case data
+                            Select Case prefix
                                 Case "C="
-                                    podaci.Drzava = istemp.Substring(2)
+                                    podaci.Drzava = namePart.Substring(2)
                                 Case "O="
-                                    podaci.Firma = istemp.Substring(3, If(istemp.LastIndexOf("HR") < 0, istemp.Length, istemp.LastIndexOf("HR")) - 3)
-                                    If istemp.LastIndexOf("HR") >= 0 Then podaci.OIB = istemp.Substring(istemp.LastIndexOf("HR") + 2)
+                                    podaci.Firma = namePart.Substring(3, If(namePart.LastIndexOf("HR") < 0, namePart.Length, namePart.LastIndexOf("HR")) - 3)
+                                    If namePart.LastIndexOf("HR") >= 0 Then podaci.OIB = namePart.Substring(namePart.LastIndexOf("HR") + 2)
                                 Case "L="
-                                    podaci.Grad = istemp.Substring(3)
+                                    podaci.Grad = namePart.Substring(3)
                                 Case "CN"
-                                    podaci.CertName = istemp.Substring(4)
+                                    podaci.CertName = namePart.Substring(4)
                             End Select
                         Next
 
                         ' parsiranje cert.Issuer
-                        temp = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
-                        For Each istemp As String In temp
-                            data = Left(istemp.TrimStart(), 2)
+                        nameParts = cert.IssuerName.Decode(X500DistinguishedNameFlags.UseSemicolons Or X500DistinguishedNameFlags.DoNotUseQuotes).Split(";"c)
+                        For Each namePart As String In nameParts
+                            prefix = Left(namePart.TrimStart(), 2)
 
-                            Select Case data
+                            Select Case prefix
                                 Case "C="
-                                    podaci.IssuerDrzava = istemp.Substring(2)
+                                    podaci.IssuerDrzava = namePart.Substring(2)
                                 Case "O="
-                                    podaci.IssuerFirma = istemp.Substring(3)
+                                    podaci.IssuerFirma = namePart.Substring(3)
                                 Case "OU"
-                                    podaci.IssuerCertName = istemp.Substring(4)
+                                    podaci.IssuerCertName = namePart.Substring(4)
                             End Select
                         Next
 
