@@ -165,7 +165,7 @@ namespace DevExpress.XtraTabbedMdi
 
         private void SyncTabs(object sender, EventArgs e)
         {
-            if (mdiParent == null) return;
+            if (mdiParent == null || mdiParent.Disposing || mdiParent.IsDisposed) return; // its children go with it
             syncing = true;
             var children = mdiParent.MdiChildren.Where(f => !f.IsDisposed && f.Visible).ToList();
             foreach (var page in tabs.TabPages.Cast<TabPage>().ToList())
