@@ -29,12 +29,12 @@ Public Class SpisakCertifikata : Inherits CollectionBase
     ''' The index is zero-based. An index out of range throws ArgumentOutOfRangeException from the
     ''' underlying list.
     ''' </summary>
-    Default Public Property CertPodaci(ByVal int As Integer) As CertPodaci
+    Default Public Property CertPodaci(ByVal index As Integer) As CertPodaci
         Get
-            Return CType(List(int), CertPodaci)
+            Return CType(List(index), CertPodaci)
         End Get
         Set(ByVal value As CertPodaci)
-            List(int) = value
+            List(index) = value
         End Set
     End Property
 End Class
